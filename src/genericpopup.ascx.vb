@@ -96,6 +96,8 @@ Partial Public Class GenericPopup
             Case PopUpWidth.Width600
                 dblPopUpWidth = 600
         End Select
+        ' btnResult1 posts back its result, unless the information popup below hides the dialog instead.
+        btnResult1.OnClientClick = String.Empty
         ''----------------use selector statement to determine how many buttons needed and what to display on them
         Select Case enumButton
             Case PopUpButton.OK

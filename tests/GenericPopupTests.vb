@@ -60,6 +60,15 @@ Public Class GenericPopupTests
         Assert.Equal(pixels, Popup("pnlAreYouSure").GetCssValue("width"))
     End Sub
 
+    <Fact>
+    Public Sub YesAfterAnInformationPopupIsReported()
+        ShowPopup("OK", "InfoShield", "Width400", "", "")
+        Press("btnResult1")
+        ShowPopup("YesNo", "QuestionShield", "Width400", "Delete", "42")
+        Press("btnResult1")
+        AssertReported("CommandName=Delete; CommandArgument=42; Result=Yes")
+    End Sub
+
     ' Fills the example page's inputs and presses its button, which calls ShowPopup.
     Private Sub ShowPopup(ByVal buttons As String, ByVal icon As String, ByVal width As String, ByVal commandName As String, ByVal commandArgument As String)
         For Each choice As String() In {New String() {"ddlButton", buttons}, New String() {"ddlIcon", icon}, New String() {"ddlWidth", width}}
