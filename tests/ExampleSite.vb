@@ -5,7 +5,8 @@
 Public Class ExampleSite
     Implements IDisposable
 
-    Public Const Address As String = "http://127.0.0.1:8090/"
+    Private Const Port As String = "8090"
+    Public Const Address As String = "http://127.0.0.1:" & Port & "/"
 
     Private ReadOnly server As Process
     Public ReadOnly Driver As ChromeDriver
@@ -13,7 +14,7 @@ Public Class ExampleSite
     Public Sub New()
         Dim root As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "..", "..", "..", ".."))
         Dim startInfo As New ProcessStartInfo("bash", IO.Path.Combine(root, "start.sh"))
-        startInfo.Environment("PORT") = "8090"
+        startInfo.Environment("PORT") = Port
         server = Process.Start(startInfo)
 
         ' The first request waits for ASP.NET to compile the page and the control.

@@ -27,4 +27,4 @@ AjaxControlToolkit.ModalPopupBehavior.prototype = {
 };
 
 AjaxControlToolkit.ModalPopupBehavior.registerClass('AjaxControlToolkit.ModalPopupBehavior', Sys.UI.Behavior);
-if (typeof (Sys) !== 'undefined') { Sys.Application.notifyScriptLoaded(); }
+Sys.Application.notifyScriptLoaded();
