@@ -98,6 +98,8 @@ Partial Public Class GenericPopup
         End Select
         ' btnResult1 posts back its result, unless the information popup below hides the dialog instead.
         btnResult1.OnClientClick = String.Empty
+        ' The close image only hides the dialog, unless an OK popup with a command name below lets it report OK.
+        btnCloseWindow.OnClientClick = "$find('mdlPopUpImSure').hide(); return false;"
         ''----------------use selector statement to determine how many buttons needed and what to display on them
         Select Case enumButton
             Case PopUpButton.OK

@@ -60,13 +60,17 @@ Public Class GenericPopupTests
         Assert.Equal(pixels, Popup("pnlAreYouSure").GetCssValue("width"))
     End Sub
 
-    <Fact>
-    Public Sub YesAfterAnInformationPopupIsReported()
-        ShowPopup("OK", "InfoShield", "Width400", "", "")
+    ' Neither OK popup leaves its button behaviour on the next popup: after an information popup Yes
+    ' is reported, and after an OK with a command name the close image reports nothing.
+    <Theory>
+    <InlineData("", "btnResult1", "CommandName=Delete; CommandArgument=42; Result=Yes")>
+    <InlineData("Save", "btnCloseWindow", "CommandName=Save; CommandArgument=7; Result=OK")>
+    Public Sub AnEarlierOkPopupLeavesNothingBehind(ByVal firstCommandName As String, ByVal buttonId As String, ByVal reported As String)
+        ShowPopup("OK", "InfoShield", "Width400", firstCommandName, "7")
         Press("btnResult1")
         ShowPopup("YesNo", "QuestionShield", "Width400", "Delete", "42")
-        Press("btnResult1")
-        AssertReported("CommandName=Delete; CommandArgument=42; Result=Yes")
+        Press(buttonId)
+        AssertReported(reported)
     End Sub
 
     ' Fills the example page's inputs and presses its button, which calls ShowPopup.
