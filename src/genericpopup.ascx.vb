@@ -9,10 +9,10 @@ Partial Public Class GenericPopup
 
     ''-----------------------------------------------Public Enumerations--------------------------------------------------
     ''Public Enumeration used to define the Buttons used in the PopUp
+    ''' <summary>
+    ''' ShowPopup lays out only OK, OKCancel, YesNo and ConfirmCancel.
+    ''' </summary>
     Public Enum PopUpButton
-        ''' <summary>
-        ''' ShowPopup lays out only OK, OKCancel, YesNo and ConfirmCancel.
-        ''' </summary>
         OK
         OKCancel
         AbortRetryIgnore
@@ -83,18 +83,18 @@ Partial Public Class GenericPopup
 
         ' Each PopUpWidth maps to that many pixels, e.g. Width450 gives 450. A value outside the
         ' enum leaves 0.
-        Dim dblPopUpWidth As Integer
+        Dim intPopUpWidth As Integer
         Select Case enumWidth
             Case PopUpWidth.Width400
-                dblPopUpWidth = 400
+                intPopUpWidth = 400
             Case PopUpWidth.Width450
-                dblPopUpWidth = 450
+                intPopUpWidth = 450
             Case PopUpWidth.Width500
-                dblPopUpWidth = 500
+                intPopUpWidth = 500
             Case PopUpWidth.Width550
-                dblPopUpWidth = 550
+                intPopUpWidth = 550
             Case PopUpWidth.Width600
-                dblPopUpWidth = 600
+                intPopUpWidth = 600
         End Select
         ' btnResult1 posts back its result, unless the information popup below hides the dialog instead.
         btnResult1.OnClientClick = String.Empty
@@ -107,7 +107,7 @@ Partial Public Class GenericPopup
                 lblPopupBodyTitle.Text = message
                 imgPopUp.ImageUrl = GetPopUpIcon(enumIcon)
                 ' The Integer converts to a Unit in pixels.
-                pnlAreYouSure.Width = dblPopUpWidth
+                pnlAreYouSure.Width = intPopUpWidth
                 trPopUpRow1.Visible = True
                 lblPopupBodyTitle.Visible = True
                 lblPopupBodyTitle.CssClass = String.Empty
@@ -138,7 +138,7 @@ Partial Public Class GenericPopup
                 lblPopupTitle.Text = title
                 lblPopupBodyTitle.Text = message
                 imgPopUp.ImageUrl = GetPopUpIcon(enumIcon)
-                pnlAreYouSure.Width = dblPopUpWidth
+                pnlAreYouSure.Width = intPopUpWidth
                 trPopUpRow1.Visible = True
                 lblPopupBodyTitle.Visible = True
                 lblPopupBodyTitle.CssClass = String.Empty
@@ -161,7 +161,7 @@ Partial Public Class GenericPopup
                 lblPopupTitle.Text = title
                 lblPopupBodyTitle.Text = message
                 imgPopUp.ImageUrl = GetPopUpIcon(enumIcon)
-                pnlAreYouSure.Width = dblPopUpWidth
+                pnlAreYouSure.Width = intPopUpWidth
                 trPopUpRow1.Visible = True
                 lblPopupBodyTitle.Visible = True
                 lblPopupBodyTitle.CssClass = String.Empty
@@ -182,7 +182,7 @@ Partial Public Class GenericPopup
                 lblPopupTitle.Text = title
                 lblPopupBodyTitle.Text = message
                 imgPopUp.ImageUrl = GetPopUpIcon(enumIcon)
-                pnlAreYouSure.Width = dblPopUpWidth
+                pnlAreYouSure.Width = intPopUpWidth
                 trPopUpRow1.Visible = True
                 lblPopupBodyTitle.Visible = True
                 lblPopupBodyTitle.CssClass = String.Empty
