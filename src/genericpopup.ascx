@@ -17,8 +17,7 @@
                         <tr>
                             <td><asp:Label ID="lblPopupTitle" runat="server" Font-Bold="true" /></td>
                             <td align="right">
-                                <asp:ImageButton ID="btnCloseWindow" runat="server" AlternateText="Close" ToolTip="Close"
-                                    OnClientClick="$find('mdlPopUpImSure').hide(); return false;" />
+                                <asp:ImageButton ID="btnCloseWindow" runat="server" AlternateText="Close" ToolTip="Close" />
                             </td>
                         </tr>
                         <tr id="trPopUpRow1" runat="server">
